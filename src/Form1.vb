@@ -70,7 +70,7 @@ Public Class Form1
         'Parameter Setting
         clk_n = Clock_N.SelectedIndex
         ' Same check as for the trigger fields: "480.6" passes and becomes 481.
-        If IsNumeric(Clock_M.Text) Then
+        If IsNumericIn(Clock_M.Text, Integer.MinValue, Integer.MaxValue) Then
             clk_m = CInt(Clock_M.text)
         Else
             MsgBox("Please input an integer into 'M'.")
@@ -106,20 +106,20 @@ Public Class Form1
         Dim buffer_len As Int32    'Buffer Length
 
         ' IsNumeric also accepts decimals. For example, "1.5" is rounded by CShort/CInt to 2. Text
-        ' outside the Int16 range makes CShort throw.
-        If IsNumeric(TriggerLevel.Text) Then
+        ' that rounds outside the field's type is refused like text that is not a number.
+        If IsNumericIn(TriggerLevel.Text, Short.MinValue, Short.MaxValue) Then
             Trigger_Level = CShort(TriggerLevel.text)
         Else
             MsgBox("Please input an integer into 'Trigger Level'.")
             Exit Sub
         End If
-        If IsNumeric(PreTriggerLen.Text) Then
+        If IsNumericIn(PreTriggerLen.Text, Integer.MinValue, Integer.MaxValue) Then
             PreTrigger_Len = CInt(PreTriggerLen.text)
         Else
             MsgBox("Please input an integer into 'Pre Trigger'.")
             Exit Sub
         End If
-        If IsNumeric(BufferLen.Text) Then
+        If IsNumericIn(BufferLen.Text, Integer.MinValue, Integer.MaxValue) Then
             buffer_len = CInt(BufferLen.text)
         Else
             MsgBox("Please input an integer into 'Buffer Len'.")
@@ -152,6 +152,12 @@ Public Class Form1
 
 
     End Sub
+
+    ' True when CShort or CInt takes the text: it is numeric and, rounded as they round it, lies
+    ' from min to max.
+    Private Function IsNumericIn(ByVal text As String, ByVal min As Double, ByVal max As Double) As Boolean
+        Return IsNumeric(text) AndAlso Math.Round(CDbl(text)) >= min AndAlso Math.Round(CDbl(text)) <= max
+    End Function
 
     Private Sub Sampling_Stop_Btn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Sampling_Stop_Btn.Click
         'SamplingStopFlag

@@ -104,8 +104,10 @@ Public Class Form1Tests
         Click(Form.OPEN_CLOSE_Btn)
         Assert.Null(Click(Form.Timer_Set_Btn))
         Assert.Equal("<Timer_Set> Complete.", Form.StatusMessage.Text)
-        Form.Clock_M.Text = "abc"
-        Assert.Equal("Please input an integer into 'M'.", Click(Form.Timer_Set_Btn))
+        For Each bad In {"abc", "9999999999"}
+            Form.Clock_M.Text = bad
+            Assert.Equal("Please input an integer into 'M'.", Click(Form.Timer_Set_Btn))
+        Next
         Form.Clock_M.Text = "0"
         Assert.Equal("These arguments are invalid.", Click(Form.Timer_Set_Btn))
     End Sub
@@ -180,10 +182,12 @@ Public Class Form1Tests
 
     <Fact> Public Sub SamplingStartChecksItsArguments()
         Click(Form.OPEN_CLOSE_Btn)
-        For Each field In {(Form.TriggerLevel, "Trigger Level"), (Form.PreTriggerLen, "Pre Trigger"), (Form.BufferLen, "Buffer Len")}
-            field.Item1.Text = "x"
-            Assert.Equal("Please input an integer into '" & field.Item2 & "'.", Click(Form.Sampling_Start_Btn))
-            Assert.Equal(Opened, Enabled())
+        For Each field In {(Form.TriggerLevel, "Trigger Level", "40000"), (Form.PreTriggerLen, "Pre Trigger", "9999999999"), (Form.BufferLen, "Buffer Len", "9999999999")}
+            For Each bad In {"x", field.Item3}
+                field.Item1.Text = bad
+                Assert.Equal("Please input an integer into '" & field.Item2 & "'.", Click(Form.Sampling_Start_Btn))
+                Assert.Equal(Opened, Enabled())
+            Next
             field.Item1.Text = "5"
         Next
         Form.PreTriggerLen.Text = "10"
