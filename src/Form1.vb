@@ -277,11 +277,10 @@ Public Class Form1
                 RtnVal = Tusbs01acc_Status_Read(CShort(ID_SEL.SelectedIndex), Sampling_Stat, Trigger_Stat, Sampling_Len)
 
                 If RtnVal <> 0 Then 'Error
+                    Timer1.Enabled = False
                     Call AccErrorMessage(RtnVal)
                     'Stop sampling
                     Call SamplingStop()
-                    ' The timer is left running here. The next tick hits Case 0, which disables
-                    ' it.
                     SamplingStatus = 0
                     Exit Sub
                 Else
@@ -314,6 +313,7 @@ Public Class Form1
                 RtnVal = Tusbs01acc_Status_Read(CShort(ID_SEL.SelectedIndex), Sampling_Stat, Trigger_Stat, Sampling_Len)
 
                 If RtnVal <> 0 Then 'Error
+                    Timer1.Enabled = False
                     Call AccErrorMessage(RtnVal)
                     'Stop sampling
                     Call SamplingStop()
