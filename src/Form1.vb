@@ -335,6 +335,14 @@ Public Class Form1
                             'Memory_Read
                             Sampling_Len = 100000
                             RtnVal = Tusbs01acc_Memory_Read(CShort(ID_SEL.SelectedIndex), tmpSampleDataBuf(0), Sampling_Len)
+                            If RtnVal <> 0 Then 'Error
+                                Timer1.Enabled = False
+                                Call AccErrorMessage(RtnVal)
+                                'Stop sampling
+                                Call SamplingStop()
+                                SamplingStatus = 0
+                                Exit Sub
+                            End If
                             'Write a file
                             For i = 0 To Sampling_Len - 1
                                 WriteLine(FileNumber, tmpSampleDataBuf(i))
