@@ -252,8 +252,6 @@ Public Class Form1
         Dim Sampling_Len As Integer
         Dim Sampling_Stat As Byte        '<Status_Read>:Sampling_Stat
         Dim Trigger_Stat As Byte         '<Status_Read>:TriggerStat
-        Dim Ch0_Sign As Byte             '<Status_Read>:Ch0_Sign
-        Dim Ch1_Sign As Byte             '<Status_Read>:Ch1_Sign
         Dim RtnVal As Int16              'Return value
 
         'Select the process by the status of sampling
