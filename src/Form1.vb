@@ -251,7 +251,7 @@ Public Class Form1
         Dim i As Int32                   'Count for writing a file
         Dim Sampling_Len As Integer
         Dim Sampling_Stat As Byte        '<Status_Read>:Sampling_Stat
-        Dim Trigger_Stat As Byte         '<Status_Read>:TriggerStat
+        Dim Overflow_Stat As Byte        '<Status_Read>:ovf
         Dim RtnVal As Int16              'Return value
 
         'Select the process by the status of sampling
@@ -272,7 +272,7 @@ Public Class Form1
                 End If
 
                 'Calls DLL function(Tusbs01acc_Status_Read)
-                RtnVal = Tusbs01acc_Status_Read(CShort(ID_SEL.SelectedIndex), Sampling_Stat, Trigger_Stat, Sampling_Len)
+                RtnVal = Tusbs01acc_Status_Read(CShort(ID_SEL.SelectedIndex), Sampling_Stat, Overflow_Stat, Sampling_Len)
 
                 If RtnVal <> 0 Then 'Error
                     Timer1.Enabled = False
@@ -308,7 +308,7 @@ Public Class Form1
                 End If
 
                 'Calls DLL function(Tusbs01acc_Status_Read)
-                RtnVal = Tusbs01acc_Status_Read(CShort(ID_SEL.SelectedIndex), Sampling_Stat, Trigger_Stat, Sampling_Len)
+                RtnVal = Tusbs01acc_Status_Read(CShort(ID_SEL.SelectedIndex), Sampling_Stat, Overflow_Stat, Sampling_Len)
 
                 If RtnVal <> 0 Then 'Error
                     Timer1.Enabled = False
