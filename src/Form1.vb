@@ -134,7 +134,7 @@ Public Class Form1
             FileNumber = FreeFile()
             ' OpenMode.Output truncates test.dat on every start. The file is opened only after
             ' Sampling_Start returns 0, so a failed start leaves no file open.
-            FileOpen(CInt(FileNumber), "test.dat", OpenMode.Output)
+            FileOpen(FileNumber, "test.dat", OpenMode.Output)
             'Sampling Start Contorl
             EnableDisableCont(2)
 
