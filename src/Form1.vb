@@ -71,7 +71,7 @@ Public Class Form1
         clk_n = Clock_N.SelectedIndex
         ' Same check as for the trigger fields: "480.6" passes and becomes 481.
         If IsNumericIn(Clock_M.Text, Integer.MinValue, Integer.MaxValue) Then
-            clk_m = CInt(Clock_M.text)
+            clk_m = CInt(Clock_M.Text)
         Else
             MsgBox("Please input an integer into 'M'.")
             Exit Sub
@@ -108,19 +108,19 @@ Public Class Form1
         ' IsNumeric also accepts decimals. For example, "1.5" is rounded by CShort/CInt to 2. Text
         ' that rounds outside the field's type is refused like text that is not a number.
         If IsNumericIn(TriggerLevel.Text, Short.MinValue, Short.MaxValue) Then
-            Trigger_Level = CShort(TriggerLevel.text)
+            Trigger_Level = CShort(TriggerLevel.Text)
         Else
             MsgBox("Please input an integer into 'Trigger Level'.")
             Exit Sub
         End If
         If IsNumericIn(PreTriggerLen.Text, Integer.MinValue, Integer.MaxValue) Then
-            PreTrigger_Len = CInt(PreTriggerLen.text)
+            PreTrigger_Len = CInt(PreTriggerLen.Text)
         Else
             MsgBox("Please input an integer into 'Pre Trigger'.")
             Exit Sub
         End If
         If IsNumericIn(BufferLen.Text, Integer.MinValue, Integer.MaxValue) Then
-            buffer_len = CInt(BufferLen.text)
+            buffer_len = CInt(BufferLen.Text)
         Else
             MsgBox("Please input an integer into 'Buffer Len'.")
             Exit Sub
